@@ -382,11 +382,21 @@ Public Class frmLEDGER
     Handles btnSHOW3.Click
 
         If lvMARGE1.SelectedItems.Count > 0 Then
+            Dim fPERIOD As New frmPERIOD
+            fPERIOD.periodSpanType = 2
+            fPERIOD.dtFIELD = "{ledger.issue_dt}"
+            fPERIOD.ShowDialog()
+            Dim cFilter As String = fPERIOD.filterFormula
+            Dim dt1 As Date = fPERIOD.dt1
+            Dim dt2 As Date = fPERIOD.dt2
+            fPERIOD.Dispose()
+
             Dim Item1 As ListViewItem
             Dim cCreditor As String = ""
             For Each Item1 In lvMARGE1.SelectedItems
+                cLEDGER_NM_v = Item1.SubItems.Item(0).Text.Trim
                 cCreditor = Item1.SubItems.Item(1).Text.Trim
-                MessageBox.Show(Item1.SubItems.Item(1).Text)
+                curLEDG(oREPORTS.LedgerType.Merged, cCreditor, cFilter, dt1, dt2)
             Next
         Else
             MessageBox.Show("Select a party first")

@@ -142,20 +142,24 @@ Namespace Global.System.Data.OleDb
             SelectCommand = New OleDbCommand(selectCommandText, selectConnection)
         End Sub
 
+        Private Function Adapter() As SqliteDataAdapter
+            Return New SqliteDataAdapter(SelectCommand.ToSqlite())
+        End Function
+
         Public Function Fill(ByVal dataSet As DataSet) As Integer
-            Return New SqliteDataAdapter(SelectCommand.ToSqlite()).Fill(dataSet)
+            Return Adapter().Fill(dataSet)
         End Function
 
         Public Function Fill(ByVal dataSet As DataSet, ByVal srcTable As String) As Integer
-            Return New SqliteDataAdapter(SelectCommand.ToSqlite()).Fill(dataSet, srcTable)
+            Return Adapter().Fill(dataSet, srcTable)
         End Function
 
         Public Function Fill(ByVal dataTable As DataTable) As Integer
-            Return New SqliteDataAdapter(SelectCommand.ToSqlite()).Fill(dataTable)
+            Return Adapter().Fill(dataTable)
         End Function
 
         Public Function FillSchema(ByVal dataTable As DataTable, ByVal schemaType As SchemaType) As DataTable
-            Return New SqliteDataAdapter(SelectCommand.ToSqlite()).FillSchema(dataTable, schemaType)
+            Return Adapter().FillSchema(dataTable, schemaType)
         End Function
     End Class
 End Namespace

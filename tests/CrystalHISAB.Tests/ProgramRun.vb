@@ -140,12 +140,12 @@ Public Module Screen
                                             End Sub)
     End Function
 
-    ''' <summary>Presses Escape in a report window's viewer.</summary>
+    ''' <summary>Presses Escape in a window, as the message loop hands the key on.</summary>
     Function PressEscape() As Func(Of Form, Boolean)
-        Return Answer(Of frmCRYSTAL_REPORT)(Sub(r)
-                                                Dim v = r.CrystalReportViewer1
-                                                Dim keyDown = System.Windows.Forms.Message.Create(v.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero)
-                                                GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(v, {keyDown})
-                                            End Sub)
+        Return Answer(Of Form)(Sub(f)
+                                   Dim c As Control = If(f.ActiveControl, f)
+                                   Dim keyDown = System.Windows.Forms.Message.Create(c.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero)
+                                   If Not c.PreProcessMessage(keyDown) Then GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {keyDown})
+                               End Sub)
     End Function
 End Module
