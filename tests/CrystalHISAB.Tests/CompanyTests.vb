@@ -32,7 +32,7 @@ Public Class CompanyTests
         LayReports(files.Values.ToArray())
         For Each named In files
             Drive(Sub() Call New oREPORTS().doCREPORT(named.Key), Report())
-            Assert.Equal(ServerReports & named.Value, Shown(0)("Report").Replace("\", "/"))
+            Assert.Equal(ServerReports & named.Value, Shown(0)("Report"))
             Assert.Equal("Acme Traders", Shown(0)("reportTitle"))
             Assert.Equal("1 Main Road", Shown(0)("reportTitle2"))
         Next
@@ -50,7 +50,7 @@ Public Class CompanyTests
         Company()
         LayReports("day_sal.rpt")
         Drive(Sub() Call New oREPORTS().doCREPORT("day_sal"), Period(#1/5/2026#, #1/20/2026#), Report())
-        Assert.Equal(ServerReports & "day_sal.rpt", Shown(0)("Report").Replace("\", "/"))
+        Assert.Equal(ServerReports & "day_sal.rpt", Shown(0)("Report"))
         Assert.Equal("({sales.s_date} >= #2026/01/05# AND {sales.s_date} <= #2026/01/20# )", Shown(0)("Selection").Trim())
         Assert.Equal("Period 05/01/2026 To 20/01/2026", Shown(0)("reportTitle3"))
     End Sub
@@ -73,7 +73,7 @@ Public Class CompanyTests
         LayReports("Trialb.rpt")
         Drive(Sub() Call New oREPORTS().doCREPORT("tb"), Report())
         Dim r = Shown(0)
-        Assert.Equal(ServerReports & "Trialb.rpt", r("Report").Replace("\", "/"))
+        Assert.Equal(ServerReports & "Trialb.rpt", r("Report"))
         Assert.Equal("TRIAL BALANCE", r("Title"))
         Assert.Equal("{trialb.ledg_id} <> '000038' AND {trialb.ledg_id} <> '000039'", r("Selection").Trim())
         Assert.Equal({If(closesLater, Today.ToString("dd/MM/yyyy"), "31/03/2026"), "False", "False", "False", "False"},
@@ -91,7 +91,7 @@ Public Class CompanyTests
         Sql(ledger, #1/2/2026#, "Cash", 1000.0, True)
         Drive(Sub() Call New oREPORTS().Ledger(oREPORTS.LedgerType.General), Period(#1/5/2026#, #1/31/2026#), Report())
         Dim r = Shown(0)
-        Assert.Equal(ServerReports & "Ledg.rpt", r("Report").Replace("\", "/"))
+        Assert.Equal(ServerReports & "Ledg.rpt", r("Report"))
         Assert.Equal("({ledger.issue_dt} >= #2026/01/05# AND {ledger.issue_dt} <= #2026/01/31# )  AND   {ledger.dr_parti}='Sales'", r("Selection").Trim())
         Assert.Equal({"JOURNAL PROPER", "100", "40"}, {r("Parameter 0"), r("Parameter 1"), r("Parameter 2")})
     End Sub

@@ -78,7 +78,7 @@ Public Class LedgerWindowTests
                     End If
                 End Sub, Period(#1/5/2026#, #1/31/2026#), Report())
         Dim r = Shown(0)
-        Assert.Equal(ServerReports & If(details, "Ledger.rpt", "Ledg.rpt"), r("Report").Replace("\", "/"))
+        Assert.Equal(ServerReports & If(details, "Ledger.rpt", "Ledg.rpt"), r("Report"))
         Assert.Equal(If(details, "JOURNAL PROPER", "JOURNAL PROPER (SUMMARY)"), r("Title"))
         Assert.Equal(details.ToString(), r("GroupTree"))
         Assert.Equal("({ledger.issue_dt} >= #2026/01/05# AND {ledger.issue_dt} <= #2026/01/31# )  AND   {ledger.dr_parti}='Sales'", r("Selection").Trim())
@@ -101,7 +101,7 @@ Public Class LedgerWindowTests
                     Click(CType(l.Controls.Find(show, True)(0), Button))
                 End Sub, Period(#1/5/2026#, #1/31/2026#), Report())
         Dim r = Shown(0)
-        Assert.Equal(ServerReports & "Ledger.rpt", r("Report").Replace("\", "/"))
+        Assert.Equal(ServerReports & "Ledger.rpt", r("Report"))
         Assert.Equal(title, r("Title"))
         Assert.Equal("({ledger.issue_dt} >= #2026/01/05# AND {ledger.issue_dt} <= #2026/01/31# )  AND   " & filter, r("Selection").Trim())
         Assert.Equal({party, debit, credit}, {r("Parameter 0"), r("Parameter 1"), r("Parameter 2")})
@@ -119,7 +119,7 @@ Public Class LedgerWindowTests
                     Click(l.btnSHOW4)
                 End Sub, Period(from, #1/31/2026#), Report())
         Dim r = Shown(0)
-        Assert.Equal(ServerReports & "Itemledg.rpt", r("Report").Replace("\", "/"))
+        Assert.Equal(ServerReports & "Itemledg.rpt", r("Report"))
         Assert.Equal("STOCK LEDGER", r("Title"))
         Assert.EndsWith("# )  AND   {itemledg.itemno}='P1'", r("Selection"))
         Assert.Equal({"Pens [P1]", "31/01/2026", "2", "BOX", If(fromOpenDate, "0", "85")},

@@ -124,7 +124,7 @@ Public Module Screen
                End Function
     End Function
 
-    ''' <summary>Reads a report window and closes it.</summary>
+    ''' <summary>Reads a report window, with "/" for "\" in what it shows, and closes it.</summary>
     Function Report() As Func(Of Form, Boolean)
         Return Answer(Of frmCRYSTAL_REPORT)(Sub(r)
                                                 Dim v = r.CrystalReportViewer1
@@ -133,7 +133,8 @@ Public Module Screen
                                                     {"StatusBar", v.DisplayStatusBar}, {"GroupButton", v.ShowGroupTreeButton}}
                                                 For Each line In v.Lines
                                                     Dim k = line.IndexOf(": ")
-                                                    seen(line.Substring(0, k)) = line.Substring(k + 2)
+                                                    ' The program's report paths keep their backslashes; MONO_IOMAP reads them as "/".
+                                                    seen(line.Substring(0, k)) = line.Substring(k + 2).Replace("\", "/")
                                                 Next
                                                 Shown.Add(seen)
                                                 r.BeginInvoke(New MethodInvoker(AddressOf r.Close))

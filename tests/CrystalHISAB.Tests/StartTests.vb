@@ -26,7 +26,7 @@ Public Class StartTests
         Assert.True(ok)
         Dim r = Shown(0)
         Assert.Equal("Win", r("Title"))
-        Assert.Equal(ServerReports & "MYREP.rpt", r("Report").Replace("\", "/"))
+        Assert.Equal(ServerReports & "MYREP.rpt", r("Report"))
         Assert.Equal("{sales.net} > 5", r("Selection"))
         Assert.Equal({"T1", "T2", "a", "", "b", "2", "False", "False"},
                      {r("reportTitle"), r("reportTitle2"), r("Parameter 0"), r("Parameter 1"), r("Parameter 2"), r("Page"), r("GroupTree"), r("StatusBar")})
