@@ -204,7 +204,7 @@ Public Class frmLEDGER
                     ' " AND " is added only when the period dialog returned a filter, so an empty
                     ' period filter leaves just the ledger condition.
                     .filterFormula = filt & IIf(filt <> "", " AND ", "") & _
-                                               "  {ledger.dr_parti}='" & cID & "'"
+                                               "  {ledger.dr_parti}='" & Replace(cID, "'", "''") & "'"
                     ' For a general ledger the name is its own key, so it is passed as is. The
                     ' other ledger types pass "name [id]" instead.
                     .aParamVALs.Add(cID)
@@ -233,7 +233,7 @@ Public Class frmLEDGER
                 With frmREPORT
                     With oCRYSTAL1
                         .filterFormula = filt & IIf(filt <> "", " AND ", "") & _
-                                                   "  {ledger.vendorid}='" & cID & "' AND " & _
+                                                   "  {ledger.vendorid}='" & Replace(cID, "'", "''") & "' AND " & _
                                                    "{ledger.ledg_mode}='P'"
                         ' cLEDGER_NM reads cLEDGER_NM_v, so the caller must set that field before
                         ' calling curLEDG, or the previous name shows in the title.
@@ -255,7 +255,7 @@ Public Class frmLEDGER
                 With frmREPORT
                     With oCRYSTAL1
                         .filterFormula = filt & IIf(filt <> "", " AND ", "") & _
-                                                    "  {ledger.customerid}='" & cID & "' AND " & _
+                                                    "  {ledger.customerid}='" & Replace(cID, "'", "''") & "' AND " & _
                                                     "{ledger.ledg_mode}='S'"
                         .aParamVALs.Add(cLEDGER_NM & " [" & cID & "]")
                         .aParamVALs.Add(ob_bal)
@@ -267,7 +267,7 @@ Public Class frmLEDGER
                 With frmREPORT
                     With oCRYSTAL1
                         .filterFormula = filt & IIf(filt <> "", " AND ", "") & _
-                                                   "  {ledger.vendorid}='" & cID & "' AND " & _
+                                                   "  {ledger.vendorid}='" & Replace(cID, "'", "''") & "' AND " & _
                                                    "{ledger.ledg_mode}='S'"
 
                         .aParamVALs.Add(cLEDGER_NM & " [" & cID & "]")
@@ -297,7 +297,7 @@ Public Class frmLEDGER
                 With frmREPORT
                     With oCRYSTAL1
                         .filterFormula = filt & IIf(filt <> "", " AND ", "") & _
-                                                   "  {itemledg.itemno}='" & cID & "'"
+                                                   "  {itemledg.itemno}='" & Replace(cID, "'", "''") & "'"
                         .aParamVALs.Add(cLEDGER_NM & " [" & cID & "]")
                         ' Stock parameter order is name, end date, quantity decimals, sale unit,
                         ' opening quantity.

@@ -47,31 +47,31 @@ Public Class frmPERIOD
 
         Dim date_from As Date
         Dim date_to As Date
-        ' Format returns a string, and assigning it to a Date converts it back using the current
-        ' culture. The pattern must therefore parse under that culture.
+        ' Format returns a string, and ParseExact reads it back to a Date with the same pattern,
+        ' whatever order the current culture gives day and month.
         Dim formatDate As String = IIf(CenturyOff, "dd/MM/yy", "dd/MM/yyyy")
 
         Select Case periodSpanType
             Case periodSpan.OpenToClose
-                date_from = Format(oOPTION1.Open_dt, formatDate)
-                date_to = Format(oOPTION1.Close_dt, formatDate)
+                date_from = Date.ParseExact(Format(oOPTION1.Open_dt, formatDate), formatDate, Nothing)
+                date_to = Date.ParseExact(Format(oOPTION1.Close_dt, formatDate), formatDate, Nothing)
             Case periodSpan.DefaToDefa
-                date_from = Format(oBASE1.Default_dt, formatDate)
-                date_to = Format(oBASE1.Default_dt, formatDate)
+                date_from = Date.ParseExact(Format(oBASE1.Default_dt, formatDate), formatDate, Nothing)
+                date_to = Date.ParseExact(Format(oBASE1.Default_dt, formatDate), formatDate, Nothing)
             Case periodSpan.OpenToDefa
-                date_from = Format(oOPTION1.Open_dt, formatDate)
-                date_to = Format(oBASE1.Default_dt, formatDate)
+                date_from = Date.ParseExact(Format(oOPTION1.Open_dt, formatDate), formatDate, Nothing)
+                date_to = Date.ParseExact(Format(oBASE1.Default_dt, formatDate), formatDate, Nothing)
             Case periodSpan.DefaToClose
-                date_from = Format(oBASE1.Default_dt, formatDate)
-                date_to = Format(oOPTION1.Close_dt, formatDate)
+                date_from = Date.ParseExact(Format(oBASE1.Default_dt, formatDate), formatDate, Nothing)
+                date_to = Date.ParseExact(Format(oOPTION1.Close_dt, formatDate), formatDate, Nothing)
             Case Else
                 date_from = Format(oOPTION1.Open_dt, "Short Date")
                 date_to = Format(oOPTION1.Close_dt, "Short Date")
                 ' An unset Date equals Nothing (MinValue). Both dates must be set, or the
                 ' open/close defaults stay in place.
                 If dt1 <> Nothing And dt2 <> Nothing Then
-                    date_from = Format(dt1, formatDate)
-                    date_to = Format(dt2, formatDate)
+                    date_from = Date.ParseExact(Format(dt1, formatDate), formatDate, Nothing)
+                    date_to = Date.ParseExact(Format(dt2, formatDate), formatDate, Nothing)
                 End If
         End Select
 
@@ -89,8 +89,8 @@ Public Class frmPERIOD
         Dim strFilter As String
         If date1 <= date2 Then
             ' Kept so a later Dt1TODt2 call can reopen with the same range.
-            dt1_v = Format(CType(date1, Date), oOPTION1.dtFormat)
-            dt2_v = Format(CType(date2, Date), oOPTION1.dtFormat)
+            dt1_v = Date.ParseExact(Format(CType(date1, Date), oOPTION1.dtFormat), oOPTION1.dtFormat, Nothing)
+            dt2_v = Date.ParseExact(Format(CType(date2, Date), oOPTION1.dtFormat), oOPTION1.dtFormat, Nothing)
 
             ' Both ends are inclusive, and dtFIELD must be set before showing the form. Example: "
             ' ({T.DT} >= #2024/04/01# AND {T.DT} <= #2025/03/31# ) ".

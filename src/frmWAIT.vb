@@ -31,6 +31,8 @@ Public Class frmWAIT
 
         g.DrawString(canvasText, myFont, brush, location)
         g.Dispose()
+        myFont.Dispose()
+        brush.Dispose()
 
         currentGradientShift += gradiantStep
         ' The shift bounces between -50 and 500 in steps of 5. Equality works only because the

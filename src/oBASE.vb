@@ -162,9 +162,9 @@ Public Class oBASE
             Case Else
                 cFn = "dd/MM/yyyy"
         End Select
-        ' CDate parses dt with the current culture. The formatted text is then converted back to
-        ' Date on return.
-        Return Format(CDate(dt), cFn)
+        ' CDate parses dt with the current culture. The formatted text is then read back to a Date
+        ' with the same format, so day and month keep their places.
+        Return Date.ParseExact(Format(CDate(dt), cFn), cFn, Nothing)
     End Function
 
     Public Function getDtFormated(ByVal dt As String) As Date
@@ -251,9 +251,9 @@ Public Class oBASE
     ''' <returns>If the test value is not a DBNull then the original value; otherwise the default value is returned.</returns>
     Public Function NVL(ByVal value As Object, ByVal nullVal As Object) As Object
         NVL = Nothing
-        If value <> Nothing Then
+        If Not IsDBNull(value) And value IsNot Nothing Then
             NVL = value
-        ElseIf value = Nothing And nullVal <> Nothing Then
+        ElseIf nullVal IsNot Nothing Then
             NVL = nullVal
         Else
             If nullVal Is Nothing Then
@@ -401,12 +401,12 @@ Public Class oBASE
     Public ReadOnly Property Default_dt() As Date
         Get
             If oOPTION1.CenturyOff Then
-                ' The stored value is formatted to text and converted back on every read, which
-                ' drops any time of day. With CenturyOff the two-digit year is parsed back by the
-                ' current culture.
-                Default_dt_v = Format(Default_dt_v, "dd/MM/yy")
+                ' The stored value is formatted to text and read back with the same format on every
+                ' read, which drops any time of day. With CenturyOff the two-digit year is read
+                ' back by the current culture's calendar.
+                Default_dt_v = Date.ParseExact(Format(Default_dt_v, "dd/MM/yy"), "dd/MM/yy", Nothing)
             Else
-                Default_dt_v = Format(Default_dt_v, "dd/MM/yyyy")
+                Default_dt_v = Date.ParseExact(Format(Default_dt_v, "dd/MM/yyyy"), "dd/MM/yyyy", Nothing)
             End If
             Return Default_dt_v
         End Get

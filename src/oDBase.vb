@@ -6,10 +6,11 @@ Public Class oDBase
     Dim conn As OleDbConnection
     Dim myConnStr_v As String = ""
     Dim RowCount_v As Integer = -1
+    Dim RowCountTable_v As String = ""
     Sub New(ByVal dbName As String, ByVal password As String)
         dbName = IIf(dbName <> "", dbName, oBASE1.DATA_PATH)
         Dim myConnStr As String = ""
-        myConnStr = "Provider=VFPOLEDB.1;Data Source=" + dbName + ";Password='';Collating Sequence=MACHINE;"
+        myConnStr = "Provider=VFPOLEDB.1;Data Source=" + dbName + ";Password='" + password + "';Collating Sequence=MACHINE;"
         myConnStr_v = myConnStr
         conn = New OleDbConnection(myConnStr)
     End Sub
@@ -28,6 +29,7 @@ Public Class oDBase
             dAdapter.Fill(ds)
         Catch ex As Exception
             MsgBox(ex.Message)
+            Return Nothing
         End Try
         Dim tb As DataTable
         tb = ds.Tables(0)
@@ -42,12 +44,13 @@ Public Class oDBase
         dAdapter.SelectCommand = New OleDbCommand(sql, conn)
         Try
             openConnection()
-            dAdapter.Fill(ds)
+            dAdapter.Fill(ds, tbName)
         Catch ex As Exception
             MsgBox(ex.Message)
+            Return Nothing
         End Try
         Dim tb As DataTable
-        tb = ds.Tables(0)
+        tb = ds.Tables(tbName)
         If Not tb.ExtendedProperties.ContainsKey("myAdapter") Then
             tb.ExtendedProperties.Add("myAdapter", dAdapter)
         End If
@@ -86,7 +89,7 @@ Public Class oDBase
         Try
             openConnection()
             dAdapter.Fill(ds, tbName)
-            Dim tb = ds.Tables(0)
+            Dim tb = ds.Tables(tbName)
             closeConnection()
             If Not tb.ExtendedProperties.ContainsKey("myAdapter") Then
                 tb.ExtendedProperties.Add("myAdapter", dAdapter)
@@ -129,7 +132,7 @@ Public Class oDBase
     Default Public ReadOnly Property RowCount(ByVal tbName As String) As Integer
         Get
 
-            If RowCount_v <> -1 Then
+            If RowCount_v <> -1 And RowCountTable_v = tbName Then
                 Return RowCount_v
             End If
 
@@ -138,6 +141,7 @@ Public Class oDBase
             Dim countCommand As OleDbCommand = conn.CreateCommand()
             countCommand.CommandText = "SELECT COUNT(*) FROM " & tbName
             RowCount_v = countCommand.ExecuteScalar
+            RowCountTable_v = tbName
             Me.closeConnection()
             Return RowCount_v
         End Get
@@ -157,9 +161,10 @@ Public Class oDBase
         Return columns_v
     End Function
     Private commaSeparatedListOfColumnNames_v As String = Nothing
+    Private commaSeparatedListOfColumnNamesTable_v As String = Nothing
     Public ReadOnly Property CommaSeparatedListOfColumnNames(ByVal tbName As String) As String
         Get
-            If commaSeparatedListOfColumnNames_v IsNot Nothing Then
+            If commaSeparatedListOfColumnNames_v IsNot Nothing And commaSeparatedListOfColumnNamesTable_v = tbName Then
                 Return commaSeparatedListOfColumnNames_v
             End If
 
@@ -176,13 +181,15 @@ Public Class oDBase
             Next
 
             commaSeparatedListOfColumnNames_v = listOfColumnNames.ToString()
+            commaSeparatedListOfColumnNamesTable_v = tbName
             Return commaSeparatedListOfColumnNames_v
         End Get
     End Property
     Private BuildSelectCommand_v As String = Nothing
+    Private BuildSelectCommandTable_v As String = Nothing
     Public ReadOnly Property BuildSelectCommand(ByVal tbName As String) As String
         Get
-            If BuildSelectCommand_v IsNot Nothing Then
+            If BuildSelectCommand_v IsNot Nothing And BuildSelectCommandTable_v = tbName Then
                 Return BuildSelectCommand_v
             End If
 
@@ -195,6 +202,7 @@ Public Class oDBase
 
 
             BuildSelectCommand_v = sqlCommand.ToString()
+            BuildSelectCommandTable_v = tbName
             Return BuildSelectCommand_v
         End Get
     End Property
@@ -220,7 +228,6 @@ Public Class oDBase
                                          columnToSortBy
         Dim dataAdapter As New OleDbDataAdapter
         dataAdapter.SelectCommand = New OleDbCommand(sqlCommand, conn)
-        MessageBox.Show(sqlCommand)
         Dim table As New DataTable
         table.Locale = CultureInfo.InvariantCulture
         dataAdapter.Fill(table)
@@ -266,7 +273,7 @@ Public Class oDBase
         Return conn.State = ConnectionState.Closed
     End Function
     Function resetCONNECTION(ByRef c As Object) As Boolean
-        c = IIf(IsDBNull(c), conn, c)
+        c = IIf(IsDBNull(c) Or c Is Nothing, conn, c)
         If c.State = ConnectionState.Open Then
             c.Close()
         End If
@@ -291,7 +298,7 @@ Public Class oDBase
         Dim tb As DataTable = DirectCast(bs.DataSource, DataTable)
         Dim dataRow As DataRow = tb.Rows(bs.Position)
         If dataRow.HasVersion(DataRowVersion.Proposed) Then
-            If Not Object.Equals(dataRow(0, DataRowVersion.Current), dataRow(0, DataRowVersion.Original)) Then
+            If Not Object.Equals(dataRow(0, DataRowVersion.Current), dataRow(0, DataRowVersion.Proposed)) Then
                 MessageBox.Show("The original and the proposed are different.")
                 Return True
             Else
@@ -325,7 +332,7 @@ Public Class oDBase
         theConn.Open()
         theCommand.Connection = theConn
         theCommand.CommandText = "SELECT hrow_no FROM " + tbName + " WHERE " + fld + "=" + n.ToString
-        hrow_no = theCommand.ExecuteScalar.ToString
+        hrow_no = oBASE1.NVL(theCommand.ExecuteScalar, 0)
         hrow_no = IIf(hrow_no > 0, hrow_no, 1)
         theConn.Close()
 

@@ -6,7 +6,7 @@ Imports System.Data.OleDb
 ''' </summary>
 Public Class oDataSetConfig
 
-    Private Const CONNECTION_STRING As String = "Provider=VFPOLEDB.1;Data Source=E:\HISABxp\DATA\001;Password="";Collating Sequence=MACHINE;"
+    Private Const CONNECTION_STRING As String = "Provider=VFPOLEDB.1;Data Source=E:\HISABxp\DATA\001;Password='';Collating Sequence=MACHINE;"
     Private Const QUERY_STRING As String = "SELECT * FROM SALES,SALTRAN,ITEM WHERE sales.invoice_no=saltran.invoice_no and saltran.itemno=item.itemno"
     ''' <summary>
     ''' The table name the report must bind to. It holds the joined rows, not only saltran

@@ -13,11 +13,11 @@ Public Class oOPTION
     Private _BillRepo_v As String
     Private _BillTitle_v As String
     ''' <summary>
-    ''' Format gives text that is converted back to a Date, so both period dates start as today with
-    ''' no time. They stay that way until Get_Dummy reads [system].
+    ''' Format gives text that is read back to a Date with the same format, so both period dates
+    ''' start as today with no time. They stay that way until Get_Dummy reads [system].
     ''' </summary>
-    Private Open_dt_v As Date = Format(Now(), "dd/MM/yy")
-    Private Close_dt_v As Date = Format(Now(), "dd/MM/yy")
+    Private Open_dt_v As Date = Date.ParseExact(Format(Now(), "dd/MM/yy"), "dd/MM/yy", Nothing)
+    Private Close_dt_v As Date = Date.ParseExact(Format(Now(), "dd/MM/yy"), "dd/MM/yy", Nothing)
     Private yesOPTION_v As Boolean = False
     Private _showFIFO_v As Boolean = False
     Private _icAfterDisc_v As Boolean = False

@@ -101,7 +101,9 @@ Public Class oREPORTS
                 .Text = "JOURNAL PROPER"
                 Dim oRpt As oCRYSTAL = oCRYSTAL1
                 filtTXT2 = .Text
-                ' Positional parameters: title text, debit opening, credit opening.
+                ' Positional parameters: title text, debit opening, credit opening. Values left
+                ' from the arguments are cleared first, so these bind in their places.
+                oCRYSTAL1.aParamVALs.Clear()
                 oCRYSTAL1.aParamVALs.Add(filtTXT2)
                 oCRYSTAL1.aParamVALs.Add(dbalCust)
                 oCRYSTAL1.aParamVALs.Add(cbalCust)
@@ -207,11 +209,11 @@ Public Class oREPORTS
                     .aParamVALs.Add(cID)
                     .aParamVALs.Add(dbalCust)
                     .aParamVALs.Add(cbalCust)
-                    .viewOPT = "GroupTree+"
+                    viewOPT = "GroupTree+"
                 End With
             Case "DEMO2"
                 filterTXT = Me.getPeriodFILTER("{sales.s_date}")
-                oCRYSTAL1.viewOPT = "GroupTree-"
+                viewOPT = "GroupTree-"
             Case "LEDGER_PROPER"
                 filterTXT = Me.getPeriodFILTER
                 Dim cID As String
@@ -228,7 +230,7 @@ Public Class oREPORTS
                     .aParamVALs.Add(cID)
                     .aParamVALs.Add(dbalCust)
                     .aParamVALs.Add(cbalCust)
-                    .viewOPT = "GroupTree+"
+                    viewOPT = "GroupTree+"
                 End With
             Case "SAL1"
                 With oCRYSTAL1

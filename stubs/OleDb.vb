@@ -19,8 +19,11 @@ Namespace Global.System.Data.OleDb
 
         Public Sub New(ByVal connectionString As String)
             connectionString_v = connectionString
-            Dim folder As String = Regex.Match(connectionString, "Data Source=([^;]*)", RegexOptions.IgnoreCase).Groups(1).Value.Trim()
-            folder = folder.Replace("\"c, Path.DirectorySeparatorChar)
+            ' Read as the provider reads it, so a malformed string throws here as it does there.
+            Dim parsed As New Common.DbConnectionStringBuilder() With {.ConnectionString = connectionString}
+            Dim folder As Object = Nothing
+            parsed.TryGetValue("Data Source", folder)
+            folder = Convert.ToString(folder).Replace("\"c, Path.DirectorySeparatorChar)
             ' FailIfMissing: a folder without the database is an error on Open, as a wrong path is
             ' for the provider.
             db = New SqliteConnection("Data Source=" & Path.Combine(folder, "hisab.db") & ";FailIfMissing=True")

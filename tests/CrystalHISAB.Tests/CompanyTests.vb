@@ -45,11 +45,21 @@ Public Class CompanyTests
         Assert.Equal("Cannot find the report file: vend2.rpt", Shown(0)("Message"))
     End Sub
 
-    <Fact>
-    Sub DaySalesReportAsksForAPeriod()
-        Company()
-        LayReports("day_sal.rpt")
-        Drive(Sub() Call New oREPORTS().doCREPORT("day_sal"), Period(#1/5/2026#, #1/20/2026#), Report())
+    ''' <summary>Also on a machine whose culture puts the month first.</summary>
+    <Theory>
+    <InlineData("en-GB")>
+    <InlineData("en-US")>
+    Sub DaySalesReportAsksForAPeriod(culture As String)
+        Dim was = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(culture)
+        Try
+            oOPTION1 = New oOPTION
+            Company()
+            LayReports("day_sal.rpt")
+            Drive(Sub() Call New oREPORTS().doCREPORT("day_sal"), Period(#1/5/2026#, #1/20/2026#), Report())
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = was
+        End Try
         Assert.Equal(ServerReports & "day_sal.rpt", Shown(0)("Report"))
         Assert.Equal("({sales.s_date} >= #2026/01/05# AND {sales.s_date} <= #2026/01/20# )", Shown(0)("Selection").Trim())
         Assert.Equal("Period 05/01/2026 To 20/01/2026", Shown(0)("reportTitle3"))
@@ -89,11 +99,13 @@ Public Class CompanyTests
         Sql(ledger, #1/3/2026#, "Sales", 40.0, False)
         Sql(ledger, #1/5/2026#, "Sales", 7.0, True)
         Sql(ledger, #1/2/2026#, "Cash", 1000.0, True)
+        oCRYSTAL1.aParamVALs.Add("from the arguments")
         Drive(Sub() Call New oREPORTS().Ledger(oREPORTS.LedgerType.General), Period(#1/5/2026#, #1/31/2026#), Report())
         Dim r = Shown(0)
         Assert.Equal(ServerReports & "Ledg.rpt", r("Report"))
         Assert.Equal("({ledger.issue_dt} >= #2026/01/05# AND {ledger.issue_dt} <= #2026/01/31# )  AND   {ledger.dr_parti}='Sales'", r("Selection").Trim())
         Assert.Equal({"JOURNAL PROPER", "100", "40"}, {r("Parameter 0"), r("Parameter 1"), r("Parameter 2")})
+        Assert.False(r.ContainsKey("Parameter 3"))
     End Sub
 
     <Fact>

@@ -60,10 +60,11 @@ Public Class LedgerWindowTests
     End Sub
 
     <Theory>
-    <InlineData(False)>
-    <InlineData(True)>
-    Sub GeneralLedgerOfTheSelectedName(details As Boolean)
+    <InlineData(False, "Sales", "Sales")>
+    <InlineData(True, "Owner's A/C", "Owner''s A/C")>
+    Sub GeneralLedgerOfTheSelectedName(details As Boolean, name As String, quoted As String)
         Company()
+        Sql("UPDATE ledger SET dr_parti = ? WHERE dr_parti = 'Sales'", name)
         LayReports("Ledg.rpt", "Ledger.rpt")
         Ledgers(Sub(l)
                     l.lvGENERAL1.Items(0).Selected = False
@@ -81,8 +82,8 @@ Public Class LedgerWindowTests
         Assert.Equal(ServerReports & If(details, "Ledger.rpt", "Ledg.rpt"), r("Report"))
         Assert.Equal(If(details, "JOURNAL PROPER", "JOURNAL PROPER (SUMMARY)"), r("Title"))
         Assert.Equal(details.ToString(), r("GroupTree"))
-        Assert.Equal("({ledger.issue_dt} >= #2026/01/05# AND {ledger.issue_dt} <= #2026/01/31# )  AND   {ledger.dr_parti}='Sales'", r("Selection").Trim())
-        Assert.Equal({"Sales", "100", "40", "Acme Traders", "1 Main Road", "Period 05/01/2026 To 31/01/2026"},
+        Assert.Equal("({ledger.issue_dt} >= #2026/01/05# AND {ledger.issue_dt} <= #2026/01/31# )  AND   {ledger.dr_parti}='" & quoted & "'", r("Selection").Trim())
+        Assert.Equal({name, "100", "40", "Acme Traders", "1 Main Road", "Period 05/01/2026 To 31/01/2026"},
                      {r("Parameter 0"), r("Parameter 1"), r("Parameter 2"), r("reportTitle"), r("reportTitle2"), r("reportTitle3")})
     End Sub
 
