@@ -311,6 +311,7 @@ Public Class frmLEDGER
         ' ShowDialog blocks, so when several rows are selected each report opens only after the
         ' previous one is closed.
         frmREPORT.ShowDialog()
+        frmREPORT.Dispose()
 
     End Sub
 

@@ -27,6 +27,7 @@ Public Class oDBase
         Try
             openConnection()
             dAdapter.Fill(ds)
+            closeConnection()
         Catch ex As Exception
             MsgBox(ex.Message)
             Return Nothing
@@ -45,6 +46,7 @@ Public Class oDBase
         Try
             openConnection()
             dAdapter.Fill(ds, tbName)
+            closeConnection()
         Catch ex As Exception
             MsgBox(ex.Message)
             Return Nothing
@@ -362,8 +364,8 @@ Public Class oDBase
                 myCommand.Connection = conn
                 openConnection()
                 myValue = myCommand.ExecuteScalar
-                closeConnection()
             Finally
+                closeConnection()
                 If myConn IsNot Nothing Then myConn.Dispose()
             End Try
         End If

@@ -110,11 +110,13 @@ Public Class oREPORTS
             End With
         End If
         frmREPORT.ShowDialog()
+        frmREPORT.Dispose()
     End Sub
 
     Public Sub allLEDGERS()
         Dim frm As frmLEDGER = New frmLEDGER
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     ''' <summary>
@@ -283,6 +285,7 @@ Public Class oREPORTS
             ' The viewer must be bound before ShowDialog so the form opens with the report loaded.
             oCRYSTAL1.setCrystalVIEWER(.CrystalReportViewer1)
             .ShowDialog()
+            .Dispose()
         End With
     End Sub
 
@@ -311,6 +314,7 @@ Public Class oREPORTS
                 .runMode = nRunMode
                 oCRYSTAL1.setCrystalVIEWER(.CrystalReportViewer1)
                 .ShowDialog()
+                .Dispose()
             End With
             ' True only when the viewer closed without an exception. A missing file or a failed
             ' run returns False.
