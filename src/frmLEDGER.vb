@@ -125,7 +125,7 @@ Public Class frmLEDGER
             Dim fPERIOD As New frmPERIOD
             ' dtFIELD names the report field that the period filter is built on. The stock ledger
             ' uses {itemledg.dt} instead.
-            fPERIOD.periodSpanType = 2
+            fPERIOD.periodSpanType = frmPERIOD.periodSpan.OpenToDefa
             fPERIOD.dtFIELD = "{ledger.issue_dt}"
             ' The filter and dates are read after the dialog closes and before Dispose.
             fPERIOD.ShowDialog()
@@ -321,7 +321,7 @@ Public Class frmLEDGER
         End If
         If lvCREDITORS1.SelectedItems.Count > 0 Then
             Dim fPERIOD As New frmPERIOD
-            fPERIOD.periodSpanType = 2
+            fPERIOD.periodSpanType = frmPERIOD.periodSpan.OpenToDefa
             fPERIOD.dtFIELD = "{ledger.issue_dt}"
             fPERIOD.ShowDialog()
             Dim cFilter As String = fPERIOD.filterFormula
@@ -354,7 +354,7 @@ Public Class frmLEDGER
         End If
         If lvDEBTORS1.SelectedItems.Count > 0 Then
             Dim fPERIOD As New frmPERIOD
-            fPERIOD.periodSpanType = 2
+            fPERIOD.periodSpanType = frmPERIOD.periodSpan.OpenToDefa
             fPERIOD.dtFIELD = "{ledger.issue_dt}"
             fPERIOD.Text = "Period of Ledgers: Debtors"
             fPERIOD.ShowDialog()
@@ -384,7 +384,7 @@ Public Class frmLEDGER
 
         If lvMARGE1.SelectedItems.Count > 0 Then
             Dim fPERIOD As New frmPERIOD
-            fPERIOD.periodSpanType = 2
+            fPERIOD.periodSpanType = frmPERIOD.periodSpan.OpenToDefa
             fPERIOD.dtFIELD = "{ledger.issue_dt}"
             fPERIOD.ShowDialog()
             Dim cFilter As String = fPERIOD.filterFormula
@@ -416,7 +416,7 @@ Public Class frmLEDGER
             Dim dt1 As Date
             Dim dt2 As Date
             With fPERIOD
-                .periodSpanType = 2
+                .periodSpanType = frmPERIOD.periodSpan.OpenToDefa
                 .dtFIELD = "{itemledg.dt}"
                 .Text = "Period of Ledgers: Stock"
                 .ShowDialog()
@@ -446,8 +446,8 @@ Public Class frmLEDGER
     End Sub
 
     Private Sub lvGENERAL1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles lvGENERAL1.KeyPress
-        ' Chr(13) is Enter, which opens the report just like a double click.
-        If e.KeyChar = Chr(13) Then
+        ' ControlChars.Cr is Enter, which opens the report just like a double click.
+        If e.KeyChar = ControlChars.Cr Then
             btnSHOW0.PerformClick()
         End If
     End Sub
@@ -457,7 +457,7 @@ Public Class frmLEDGER
     End Sub
 
     Private Sub lvCREDITORS1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles lvCREDITORS1.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             btnSHOW1.PerformClick()
         End If
     End Sub
@@ -467,7 +467,7 @@ Public Class frmLEDGER
     End Sub
 
     Private Sub lvDEBTORS1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles lvDEBTORS1.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             btnSHOW2.PerformClick()
         End If
     End Sub
@@ -477,7 +477,7 @@ Public Class frmLEDGER
     End Sub
 
     Private Sub lvITEMS1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles lvITEMS1.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = ControlChars.Cr Then
             btnSHOW4.PerformClick()
         End If
     End Sub

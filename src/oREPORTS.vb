@@ -24,7 +24,7 @@ Public Class oREPORTS
         Dim frm As frmPERIOD = New frmPERIOD
 
         With frm
-            .periodSpanType = 2
+            .periodSpanType = frmPERIOD.periodSpan.OpenToDefa
             .dtFIELD = "{ledger.issue_dt}"
             .ShowDialog()
             rFILTER = .filterFormula
