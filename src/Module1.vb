@@ -34,7 +34,7 @@ Module Module1
         If cmdArgs.Length > 0 Then
             cnt = UBound(cmdArgs)
             For k = 0 To cnt
-                cCurrArg = cmdArgs(k).ToString.Trim
+                cCurrArg = cmdArgs(k).Trim
                 Select Case k
                     Case 0
                         ' The master key is accepted anywhere. The ordinary key is accepted only
@@ -72,15 +72,15 @@ Module Module1
                             For i = 0 To UBound(aParam)
                                 Select Case i
                                     Case 0
-                                        oCRYSTAL1.winTITLE = aParam(i).ToString
+                                        oCRYSTAL1.winTITLE = aParam(i)
                                     Case 1
-                                        oCRYSTAL1.reportTitle = aParam(i).ToString
+                                        oCRYSTAL1.reportTitle = aParam(i)
                                     Case 2
-                                        oCRYSTAL1.reportTitle2 = aParam(i).ToString
+                                        oCRYSTAL1.reportTitle2 = aParam(i)
                                     Case 3
-                                        oCRYSTAL1.reportTitle3 = aParam(i).ToString
+                                        oCRYSTAL1.reportTitle3 = aParam(i)
                                     Case 4
-                                        oCRYSTAL1.reportTitle4 = aParam(i).ToString
+                                        oCRYSTAL1.reportTitle4 = aParam(i)
                                 End Select
                                 If i > 4 Then Exit For
                             Next

@@ -229,7 +229,7 @@ Public Class oCRYSTAL
                     If aOPT(4) = False Then
                         ' Every digit anywhere in the token is joined together. "pp(12)" and
                         ' "pp1x2" both give page 12.
-                        Dim oStr1 As String = screenVIEWopt(N).ToString().Trim()
+                        Dim oStr1 As String = screenVIEWopt(N).Trim()
                         Dim nStr As String = ""
                         Dim n1 As Integer = 0 'temporary counter
                         For n1 = 1 To oStr1.Length

@@ -26,8 +26,6 @@ Public Class frmLEDGER
         ' Esc closes the form through the Close button.
         Me.CancelButton = btnCLOSE1
         List_Load()
-        Dim ij = Me.lvGENERAL1
-        ij = Nothing
     End Sub
 
     Private Sub List_Load()
@@ -178,8 +176,8 @@ Public Class frmLEDGER
 
             .viewOPT = ""
 
-            .reportTitle3 = "Period " & Format(dt1, oOPTION1.dtFormat).ToString & _
-                            " To " & Format(dt2, oOPTION1.dtFormat).ToString
+            .reportTitle3 = "Period " & Format(dt1, oOPTION1.dtFormat) & _
+                            " To " & Format(dt2, oOPTION1.dtFormat)
 
             .myReportName = mrptnm
 
@@ -285,7 +283,6 @@ Public Class frmLEDGER
                 ' 3 subtracts it, and positive westage is always subtracted. For example, 100
                 ' (mode 2) + 20 (mode 5) - 30 (mode 3) - 5 westage = 85.
                 If dt1 > oOPTION1.Open_dt Then
-                    Dim Open_dt As Date = CDate(Format(dt1, "yyyy/MM/dd"))
                     ob_Qty = oBASE1.NVL(oDbase1.getMeAvalue("SELECT SUM(IIf(ledg_mode = 2, qty, 0.0) + " & _
                                                "IIf(ledg_mode = 5, qty, 0.0) - " & _
                                                "IIF(ledg_mode=3,qty,0.0) - " & _

@@ -83,8 +83,8 @@ Public Class frmPERIOD
     Private Sub btnSHOW_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSHOW.Click
         ' The yyyy/MM/dd form makes the string comparison below chronological. For example,
         ' "2023/12/31" < "2024/01/01".
-        Dim date1 As String = Format(CType(dtpADMIN_DT1.Text, Date), "yyyy/MM/dd").ToString
-        Dim date2 As String = Format(CType(dtpADMIN_DT2.Text, Date), "yyyy/MM/dd").ToString
+        Dim date1 As String = Format(CType(dtpADMIN_DT1.Text, Date), "yyyy/MM/dd")
+        Dim date2 As String = Format(CType(dtpADMIN_DT2.Text, Date), "yyyy/MM/dd")
 
         Dim strFilter As String
         If date1 <= date2 Then
@@ -94,8 +94,8 @@ Public Class frmPERIOD
 
             ' Both ends are inclusive, and dtFIELD must be set before showing the form. Example: "
             ' ({T.DT} >= #2024/04/01# AND {T.DT} <= #2025/03/31# ) ".
-            strFilter = " (" & dtFIELD & " >= #" & date1.ToString.Trim
-            strFilter = strFilter & "# AND " & dtFIELD & " <= #" & date2.ToString.Trim & "# ) "
+            strFilter = " (" & dtFIELD & " >= #" & date1.Trim
+            strFilter = strFilter & "# AND " & dtFIELD & " <= #" & date2.Trim & "# ) "
             ' Set only here, so it stays empty until a valid range is confirmed.
             Me.filterFormula = strFilter
             Me.Close()

@@ -13,8 +13,7 @@ Public Class frmWAIT
     End Sub
 
     Protected Overridable Sub TimerOnTick(ByVal obj As Object, ByVal ea As System.EventArgs) Handles tmrAnimation.Tick
-        Dim fontSize As Integer = 96
-        fontSize = 50
+        Dim fontSize As Integer = 50
 
         ' Draws straight onto the form on each tick rather than in Paint, so each frame overwrites
         ' the last one.

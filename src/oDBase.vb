@@ -203,7 +203,7 @@ Public Class oDBase
                                            tbName
 
 
-            BuildSelectCommand_v = sqlCommand.ToString()
+            BuildSelectCommand_v = sqlCommand
             BuildSelectCommandTable_v = tbName
             Return BuildSelectCommand_v
         End Get
@@ -248,7 +248,7 @@ Public Class oDBase
         Return myCommand
     End Function
     Function newCommand(ByVal sql As String, ByVal addConn As Boolean) As OleDbCommand
-        Dim myCommand As New OleDbCommand()
+        Dim myCommand As OleDbCommand
         If addConn Then
             myCommand = New OleDbCommand(sql, conn)
         Else
@@ -282,14 +282,14 @@ Public Class oDBase
         Return c.State = ConnectionState.Closed
     End Function
     Function newConn() As OleDbConnection
-        Dim connNew As New OleDbConnection()
+        Dim connNew As OleDbConnection
         Dim connStrn As String = conn.ConnectionString
         connNew = New OleDbConnection(connStrn)
         Return connNew
     End Function
     Function newConn(ByVal cnStrn As String) As OleDbConnection
         cnStrn = IIf(IsDBNull(cnStrn) Or cnStrn = "", conn.ConnectionString, cnStrn)
-        Dim connNew As New OleDbConnection()
+        Dim connNew As OleDbConnection
         connNew = New OleDbConnection(cnStrn)
         Return connNew
     End Function
@@ -358,7 +358,6 @@ Public Class oDBase
     Function getMeAvalue(ByVal sql As String) As Object
         Dim myValue As Object = Nothing
         If sql <> "" Then
-            Dim myConn As OleDb.OleDbConnection = getConnection(myConnStr)
             Try
                 Dim myCommand = newCommand(sql)
                 myCommand.Connection = conn
@@ -366,7 +365,6 @@ Public Class oDBase
                 myValue = myCommand.ExecuteScalar
             Finally
                 closeConnection()
-                If myConn IsNot Nothing Then myConn.Dispose()
             End Try
         End If
         Return myValue

@@ -721,7 +721,7 @@ Public Class oOPTION
         Dim xConnection As OleDb.OleDbConnection = oOPTION_CONNECTION
         xConnection.Open()
         Dim xsqlComm As New OleDb.OleDbCommand(xSQL, xConnection)
-        Dim DataAdapter As New OleDb.OleDbDataAdapter()
+        Dim DataAdapter As OleDb.OleDbDataAdapter
         Dim DataSet As New DataSet
         Dim oDBase As New oDBase(oBASE1.DATA_PATH, "")
         ' The adapter from oDBase fills the DataSet. Later it only carries the update command,

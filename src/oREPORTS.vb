@@ -20,7 +20,6 @@ Public Class oREPORTS
     ''' </summary>
     Public Sub Ledger(ByVal opt As LedgerType)
         Dim rFILTER As String, rDT1 As Date, rDT2 As Date
-        Dim DEBG As Boolean = False
         Dim frm As frmPERIOD = New frmPERIOD
 
         With frm
@@ -34,11 +33,9 @@ Public Class oREPORTS
         End With
         frm = Nothing
 
-        Dim cID As String = "", cNM As String
+        Dim cID As String = ""
 
         cID = "Sales"
-
-        cNM = cID
 
         Select Case opt
             Case LedgerType.General, LedgerType.Creditors, LedgerType.Debtors, LedgerType.Merged
@@ -73,8 +70,8 @@ Public Class oREPORTS
             .filterFormula = filt + _
              IIf(filt <> "", " AND ", "") + _
              "  {ledger.dr_parti}='" + cID + "'"
-            .reportTitle3 = "Period " + Format(dt1, oOPTION1.dtFormat).ToString + _
-                           " To " + Format(dt2, oOPTION1.dtFormat).ToString
+            .reportTitle3 = "Period " + Format(dt1, oOPTION1.dtFormat) + _
+                           " To " + Format(dt2, oOPTION1.dtFormat)
             .myReportName = rptFILE
             .reportTitle4 = filtTXT2
         End With
@@ -99,7 +96,6 @@ Public Class oREPORTS
 
             With frmREPORT
                 .Text = "JOURNAL PROPER"
-                Dim oRpt As oCRYSTAL = oCRYSTAL1
                 filtTXT2 = .Text
                 ' Positional parameters: title text, debit opening, credit opening. Values left
                 ' from the arguments are cleared first, so these bind in their places.
@@ -268,8 +264,8 @@ Public Class oREPORTS
                 .reportTitle2 = oOPTION1.co_add1
                 ' The period title is set only when a period filter was chosen.
                 If filterTXT <> "" Then
-                    .reportTitle3 = "Period " + Format(dt1, oOPTION1.dtFormat).ToString + _
-                           " To " + Format(dt2, oOPTION1.dtFormat).ToString
+                    .reportTitle3 = "Period " + Format(dt1, oOPTION1.dtFormat) + _
+                           " To " + Format(dt2, oOPTION1.dtFormat)
                 End If
                 ' The period filter comes first. Any filter already set, such as the TB one, is
                 ' joined after it with AND.
