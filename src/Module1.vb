@@ -124,7 +124,7 @@ Module Module1
         ' With no report name (fewer than three arguments, or a rejected key), nothing runs and
         ' the result stays as set above.
         If cREPORT_F <> "" Then
-            oOPTION1.Get_Dummy()
+            oOPTION1.Get_Options()
             If cHRPT_F <> "" Then
                 ' The marker file exists only for the length of the run. One that already exists
                 ' is reused, and either way it is deleted after the report.

@@ -424,13 +424,13 @@ Public Class frmLEDGER
             End With
             Dim Item1 As ListViewItem
             Dim cLEDGER As String
-            Dim cDebtor As String = ""
+            Dim cITEMNO As String = ""
             For Each Item1 In lvITEMS1.SelectedItems
                 cLEDGER = Item1.SubItems.Item(0).Text.Trim
                 cLEDGER_NM_v = cLEDGER
                 ' Column 1 holds the itemno used for the stock query and the filter.
-                cDebtor = Item1.SubItems.Item(1).Text.Trim
-                curLEDG(oREPORTS.LedgerType.Stock, cDebtor, cFilter, dt1, dt2)
+                cITEMNO = Item1.SubItems.Item(1).Text.Trim
+                curLEDG(oREPORTS.LedgerType.Stock, cITEMNO, cFilter, dt1, dt2)
             Next
         Else
             MessageBox.Show("Select a product first")

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Holds the company's settings and details. Get_Dummy fills them from the [general] and [system]
+''' Holds the company's settings and details. Get_Options fills them from the [general] and [system]
 ''' tables, and yesOPTION turns True once that load has finished.
 ''' </summary>
 Public Class oOPTION
@@ -14,7 +14,7 @@ Public Class oOPTION
     Private _BillTitle_v As String
     ''' <summary>
     ''' Format gives text that is read back to a Date with the same format, so both period dates
-    ''' start as today with no time. They stay that way until Get_Dummy reads [system].
+    ''' start as today with no time. They stay that way until Get_Options reads [system].
     ''' </summary>
     Private Open_dt_v As Date = Date.ParseExact(Format(Now(), "dd/MM/yy"), "dd/MM/yy", Nothing)
     Private Close_dt_v As Date = Date.ParseExact(Format(Now(), "dd/MM/yy"), "dd/MM/yy", Nothing)
@@ -64,11 +64,11 @@ Public Class oOPTION
     ''' Always returns True. Every row of [general] and [system] is read in turn, and each row
     ''' overwrites the fields, so the last row's values are kept.
     ''' </summary>
-    Public Function Get_Dummy() As Boolean
+    Public Function Get_Options() As Boolean
         Dim xSQL As String = "SELECT TOP 1 * FROM [general] ;"
         ' This replaces the TOP 1 query above, so all rows of [general] are read.
         xSQL = "SELECT * FROM [general] ;"
-        Get_Dummy = True
+        Get_Options = True
         Dim xConnection As New OleDb.OleDbConnection(oBASE1.cCONNECTION_String_DATA)
         Dim xsqlComm As New OleDb.OleDbCommand(xSQL, xConnection)
         If xConnection.State = ConnectionState.Closed Then

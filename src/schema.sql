@@ -1,7 +1,7 @@
 -- The company data folder's tables, for the SQLite file hisab.db in that folder:
 --   sqlite3 DATAFOLDER/hisab.db < src/schema.sql
 -- Dates are DATE stored as yyyy-MM-dd, logicals BOOLEAN stored as 0 or 1. The [general]
--- columns that oOPTION.Get_Dummy reads default to blank values, as in a new record.
+-- columns that oOPTION.Get_Options reads default to blank values, as in a new record.
 CREATE TABLE general (
     sal_round BOOLEAN DEFAULT 0, pur_round BOOLEAN DEFAULT 0,
     prnt_d BOOLEAN DEFAULT 0, bill_wise_pay BOOLEAN DEFAULT 0,

@@ -8,7 +8,7 @@ Public Class CompanyTests
     Private Sub Company(Optional centuryOff As Boolean = False, Optional billWise As Boolean = True, Optional closeDt As Date = #3/31/2026#)
         Sql("INSERT INTO general (Century_Off, bill_wise_pay, bill_pay_choose, pur_BtoB) VALUES (?, ?, 1, 1)", centuryOff, billWise)
         Sql("INSERT INTO system (open_dt, close_dt, co_nm, add1) VALUES (?, ?, 'Acme Traders', '1 Main Road')", #4/1/2025#, closeDt)
-        oOPTION1.Get_Dummy()
+        oOPTION1.Get_Options()
     End Sub
 
     <Theory>

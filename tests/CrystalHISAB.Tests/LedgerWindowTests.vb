@@ -25,7 +25,7 @@ Public Class LedgerWindowTests
         Sql("INSERT INTO itemtran (itemno) VALUES ('P1')")
         Sql("INSERT INTO itemledg (itemno, dt, ledg_mode, qty, westage) VALUES ('P1', ?, 2, 100, 0), ('P1', ?, 5, 20, 0), " &
             "('P1', ?, 3, 30, 0), ('P1', ?, 4, 0, 5), ('P1', ?, 2, 1000, 0)", #1/2/2026#, #1/3/2026#, #1/4/2026#, #1/4/2026#, #1/6/2026#)
-        oOPTION1.Get_Dummy()
+        oOPTION1.Get_Options()
     End Sub
 
     ''' <summary>Each list's rows as "text|subitems", and the index of its selected row.</summary>
@@ -53,7 +53,7 @@ Public Class LedgerWindowTests
 
     <Fact>
     Sub EmptyTablesLeaveTheListsEmpty()
-        oOPTION1.Get_Dummy()
+        oOPTION1.Get_Options()
         Dim seen As String() = Nothing
         Ledgers(Sub(l) seen = Rows(l))
         Assert.Equal({"", "", "", "", ""}, seen)
@@ -129,7 +129,7 @@ Public Class LedgerWindowTests
 
     <Fact>
     Sub ShowWithNothingSelectedAsksForASelection()
-        oOPTION1.Get_Dummy()
+        oOPTION1.Get_Options()
         Dim answers As New List(Of Func(Of Form, Boolean))
         For tab As Integer = 0 To 4
             Dim t = tab
@@ -147,7 +147,7 @@ Public Class LedgerWindowTests
 
     <Fact>
     Sub EscapeClosesTheWindow()
-        oOPTION1.Get_Dummy()
+        oOPTION1.Get_Options()
         Drive(Sub() Call New oREPORTS().allLEDGERS(), PressEscape())
     End Sub
 End Class

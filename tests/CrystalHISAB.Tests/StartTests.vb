@@ -14,7 +14,7 @@ Public Class StartTests
     <Fact>
     Sub ReportByAnyNameOpensItsFileAsTheArgumentsSay()
         LayReports("MYREP.rpt")
-        oOPTION1.Get_Dummy()
+        oOPTION1.Get_Options()
         With oCRYSTAL1
             .winTITLE = "Win" : .reportTitle = "T1" : .reportTitle2 = "T2"
             .filterFormula = "{sales.net} > 5"
@@ -35,7 +35,7 @@ Public Class StartTests
 
     <Fact>
     Sub ReportNameWithNoFileIsRefused()
-        oOPTION1.Get_Dummy()
+        oOPTION1.Get_Options()
         Dim ok As Boolean = True
         Drive(Sub() ok = New oREPORTS().runAnyREPORT("norep"), Message())
         Assert.False(ok)
@@ -44,7 +44,7 @@ Public Class StartTests
 
     <Fact>
     Sub ItemledgWithNoFileOpensTheEmbeddedReport()
-        oOPTION1.Get_Dummy()
+        oOPTION1.Get_Options()
         Dim ok As Boolean
         Drive(Sub() ok = New oREPORTS().runAnyREPORT("itemledg", 1), Report())
         Assert.True(ok)
